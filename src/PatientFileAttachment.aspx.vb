@@ -327,13 +327,13 @@ Partial Class EMR_PatientFileAttachment
         If String.IsNullOrEmpty(fileName) OrElse fileName.IndexOfAny(Path.GetInvalidFileNameChars()) >= 0 Then
             Return False
         End If
-        Dim baseFull As String = Path.GetFullPath(folderPath).TrimEnd("\"c)
+        Dim baseFull As String = Path.GetFullPath(folderPath).TrimEnd(Path.DirectorySeparatorChar)
         Dim fileFull As String = Path.GetFullPath(Path.Combine(folderPath, fileName))
         Dim fileDir As String = Path.GetDirectoryName(fileFull)
         If fileDir Is Nothing Then
             Return False
         End If
-        Return String.Equals(fileDir.TrimEnd("\"c), baseFull, StringComparison.OrdinalIgnoreCase)
+        Return String.Equals(fileDir.TrimEnd(Path.DirectorySeparatorChar), baseFull, StringComparison.OrdinalIgnoreCase)
     End Function
 
     'Folder Create 

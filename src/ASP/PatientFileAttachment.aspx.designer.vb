@@ -20,7 +20,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ScriptManager2 As Global.System.Web.UI.ScriptManager
 
     '''<summary>
     '''updateProgress1 control.
@@ -29,7 +28,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents updateProgress1 As Global.System.Web.UI.UpdateProgress
 
     '''<summary>
     '''hidliId control.
@@ -38,7 +36,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidliId As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''DivRightCloseButton control.
@@ -47,7 +44,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents DivRightCloseButton As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''rptFileName control.
@@ -56,7 +52,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents rptFileName As Global.System.Web.UI.WebControls.Repeater
 
     '''<summary>
     '''divFileCategoryList control.
@@ -65,7 +60,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents divFileCategoryList As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''UpdatePanel1 control.
@@ -74,7 +68,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents UpdatePanel1 As Global.System.Web.UI.UpdatePanel
 
     '''<summary>
     '''divNewDoc control.
@@ -83,7 +76,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents divNewDoc As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''btnRefresh control.
@@ -92,7 +84,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btnRefresh As Global.System.Web.UI.HtmlControls.HtmlInputButton
 
     '''<summary>
     '''divprint control.
@@ -101,7 +92,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents divprint As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''divnRows control.
@@ -110,7 +100,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents divnRows As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''btnNewDoc control.
@@ -119,7 +108,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btnNewDoc As Global.System.Web.UI.HtmlControls.HtmlInputButton
 
     '''<summary>
     '''btFolderload control.
@@ -128,7 +116,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btFolderload As Global.System.Web.UI.HtmlControls.HtmlInputButton
 
     '''<summary>
     '''divThumbNails control.
@@ -137,7 +124,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents divThumbNails As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''DivContent1 control.
@@ -146,7 +132,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents DivContent1 As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''hidphyslno control.
@@ -155,7 +140,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidphyslno As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hidDsSlno control.
@@ -164,7 +148,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidDsSlno As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hidFolderName control.
@@ -173,7 +156,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidFolderName As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''FileUpload1 control.
@@ -182,7 +164,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents FileUpload1 As Global.System.Web.UI.WebControls.FileUpload
 
     '''<summary>
     '''hidfileName control.
@@ -191,7 +172,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidfileName As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''spfile control.
@@ -200,7 +180,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents spfile As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''txtDocumentDate control.
@@ -209,7 +188,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtDocumentDate As Global.System.Web.UI.HtmlControls.HtmlInputText
 
     '''<summary>
     '''cmbFolder control.
@@ -218,7 +196,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents cmbFolder As Global.System.Web.UI.WebControls.DropDownList
 
     '''<summary>
     '''txtFileDescription control.
@@ -227,7 +204,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtFileDescription As Global.System.Web.UI.HtmlControls.HtmlTextArea
 
     '''<summary>
     '''lblAllowedTypes control.
@@ -236,7 +212,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents lblAllowedTypes As Global.System.Web.UI.WebControls.Label
 
     '''<summary>
     '''lblMaxFileSize control.
@@ -245,7 +220,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents lblMaxFileSize As Global.System.Web.UI.WebControls.Label
 
     '''<summary>
     '''hdnMaxFileSize control.
@@ -254,7 +228,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnMaxFileSize As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''btAdd control.
@@ -263,7 +236,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btAdd As Global.System.Web.UI.WebControls.Button
 
     '''<summary>
     '''btCancel control.
@@ -272,7 +244,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btCancel As Global.System.Web.UI.WebControls.Button
 
     '''<summary>
     '''divAttach control.
@@ -281,7 +252,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents divAttach As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''UpdatePanel2 control.
@@ -290,7 +260,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents UpdatePanel2 As Global.System.Web.UI.UpdatePanel
 
     '''<summary>
     '''form1 control.
@@ -299,7 +268,6 @@ Public Class emr_patientfileattachment_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New()
@@ -499,7 +467,6 @@ Public Class emr_patientfileattachment_aspx
         Me.UpdatePanel1 = ctrl
         ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControl__control3))
         ctrl.ID = "UpdatePanel1"
-        CType(ctrl, IAttributeAccessor).SetAttribute("Style", "height: 100%; width: 100%;" & vbCrLf & "                        box-sizing: border-box;")
         Me.__BuildControl__control10(ctrl.Triggers)
         Return ctrl
     End Function

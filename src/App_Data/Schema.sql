@@ -1,0 +1,98 @@
+-- The tables that the patient file attachment page reads and writes, with the rows a run needs.
+-- Column names: the table's prefix, then C, N or D for text, number or date, then the name.
+
+CREATE TABLE FILE_FOLDER (
+    FFN_SLNO integer PRIMARY KEY,
+    FFC_NAME varchar(100) NOT NULL,
+    FFC_ACTIVE char(1) NOT NULL DEFAULT 'Y',
+    FFC_REPORT char(1) NOT NULL DEFAULT 'N'
+);
+
+CREATE TABLE PORTAL_FOLDER (
+    PPN_PHYSLNO integer NOT NULL REFERENCES FILE_FOLDER,
+    PPC_USERCODE varchar(20) NOT NULL
+);
+
+CREATE TABLE SCANNED_FILEPATH (
+    SFN_PATHID integer PRIMARY KEY,
+    SFC_FTPPATH varchar(250),
+    SFC_FTPPATHUSNAME varchar(50),
+    SFC_FTPPATHPWD varchar(50)
+);
+
+CREATE TABLE HOSPITAL_SETTINGS (
+    HSC_FTPIMAGEPATH varchar(250),
+    HSC_FTPUSERNAME varchar(50),
+    HSC_FTPPASSWORD varchar(50)
+);
+
+CREATE TABLE PATIENT (
+    PTC_PTNO varchar(20) PRIMARY KEY,
+    PTC_NAME varchar(100) NOT NULL,
+    PTN_PATHID integer REFERENCES SCANNED_FILEPATH,
+    PTN_DAYAGE integer,
+    PTN_MONTHAGE integer,
+    PTN_YEARAGE integer
+);
+
+CREATE TABLE IP_ADMISSION (
+    IPC_IPNO varchar(20) PRIMARY KEY,
+    IPC_PTNO varchar(20) NOT NULL REFERENCES PATIENT,
+    IPD_ADMITDATE timestamp NOT NULL,
+    IPD_DISCHARGEDATE timestamp
+);
+
+CREATE TABLE DISCHARGE_SUMMARY (
+    DSN_SLNO serial PRIMARY KEY,
+    DSC_IPNO varchar(20) NOT NULL REFERENCES IP_ADMISSION,
+    DSC_DOCODE varchar(20) NOT NULL,
+    DSC_CVSLNO varchar(20),
+    DSC_TRSLNO varchar(20)
+);
+
+CREATE TABLE PATIENT_FILE (
+    PFN_SLNO serial PRIMARY KEY,
+    PFC_PTNO varchar(20) NOT NULL,
+    PFC_IPNO varchar(20),
+    PFC_DOCODE varchar(20),
+    PFC_VISITSLNO varchar(20),
+    PFN_PHYSLNO integer NOT NULL REFERENCES FILE_FOLDER,
+    PFD_DOCUMENTDATE date NOT NULL,
+    PFC_DESCRIPTION varchar(1000),
+    PFC_FILENAME varchar(250) NOT NULL,
+    PFC_FTPFILENAME varchar(250) NOT NULL,
+    PFC_FILETYPE varchar(20) NOT NULL,
+    PFC_FILESIZE varchar(20),
+    PFN_FTPPATHID integer,
+    PFC_USERCODE varchar(20),
+    PFN_DSSLNO integer REFERENCES DISCHARGE_SUMMARY,
+    PFC_CVSLNO varchar(20),
+    PFC_TRSLNO varchar(20),
+    PFD_ADMITDATE timestamp,
+    PFD_DISCHARGEDATE timestamp,
+    PFN_DAYAGE integer,
+    PFN_MONTHAGE integer,
+    PFN_YEARAGE integer
+);
+
+INSERT INTO FILE_FOLDER (FFN_SLNO, FFC_NAME, FFC_ACTIVE, FFC_REPORT) VALUES
+    (1, 'Lab Reports', 'Y', 'N'),
+    (2, 'Radiology', 'Y', 'N'),
+    (3, 'Consent Forms', 'Y', 'N'),
+    (4, 'Procedure Results', 'Y', 'Y'),
+    (5, 'Old Records', 'N', 'N');
+
+INSERT INTO PORTAL_FOLDER (PPN_PHYSLNO, PPC_USERCODE) VALUES (1, 'PORTAL'), (3, 'PORTAL');
+
+-- The FTP addresses are set by the start command to the FTP server it runs
+INSERT INTO HOSPITAL_SETTINGS (HSC_FTPIMAGEPATH, HSC_FTPUSERNAME, HSC_FTPPASSWORD) VALUES ('', 'ftpuser', 'ftppass');
+INSERT INTO SCANNED_FILEPATH (SFN_PATHID, SFC_FTPPATH, SFC_FTPPATHUSNAME, SFC_FTPPATHPWD) VALUES (1, '', 'ftpuser', 'ftppass');
+
+INSERT INTO PATIENT (PTC_PTNO, PTC_NAME, PTN_PATHID, PTN_DAYAGE, PTN_MONTHAGE, PTN_YEARAGE) VALUES
+    ('PT0001', 'Sample Patient', NULL, 12, 4, 56),
+    ('PT0002', 'Patient With Own Store', 1, 3, 1, 30);
+
+INSERT INTO IP_ADMISSION (IPC_IPNO, IPC_PTNO, IPD_ADMITDATE, IPD_DISCHARGEDATE) VALUES
+    ('IP0001', 'PT0001', '2026-11-02 09:15:00', '2026-11-09 16:40:00');
+
+INSERT INTO DISCHARGE_SUMMARY (DSC_IPNO, DSC_DOCODE, DSC_CVSLNO) VALUES ('IP0001', 'DOC01', 'CV0001');
