@@ -253,7 +253,7 @@ Partial Class EMR_PatientFileAttachment
                     objNewfilename(0) = FileName.Substring(0, (iPos))
                     objNewfilename(1) = FileName.Substring(iPos + 1)
                 End If
-                Dim newfilename As String = objNewfilename(0).Replace("+", "").Replace("@", "").Replace("%", "").Replace(">?", "") + "_" + Date.Now.ToString("ddMMyyyyhhmmss")
+                Dim newfilename As String = If(objNewfilename(0), "").Replace("+", "").Replace("@", "").Replace("%", "").Replace(">?", "") + "_" + Date.Now.ToString("ddMMyyyyhhmmss")
                 If objNewfilename.Length > 1 Then
                     newfilename += "." & objNewfilename(1)
                 End If
