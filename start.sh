@@ -11,11 +11,12 @@ as_pg=()
 [ "$(id -u)" = 0 ] && as_pg=(runuser -u postgres --)
 mkdir -p "$run" "$run/ftp/PatientDocs" "$run/ftp/DischargeSummaryFiles" "$run/ftp/OwnStore/PatientDocs" "$top/src/Documents/Temp"
 
-dotnet build "$top/src/App.vbproj" -nologo -v quiet
-dotnet build "$top/stubs/SignIn/SignIn.vbproj" -nologo -v quiet
+dotnet build "$top/src/App.vbproj" -nologo -v q -clp:NoSummary
+dotnet build "$top/stubs/SignIn/SignIn.vbproj" -nologo -v q -clp:NoSummary
 
 if [ ! -d "$run/pgdata" ]; then
-  mkdir -p "$run/pgdata" && [ ${#as_pg[@]} -eq 0 ] || chown postgres "$run/pgdata"
+  mkdir -p "$run/pgdata"
+  [ ${#as_pg[@]} -eq 0 ] || chown postgres "$run/pgdata"
   "${as_pg[@]}" "$pgbin/initdb" -D "$run/pgdata" -U postgres --auth=trust >"$run/initdb.log"
   fresh=1
 fi
