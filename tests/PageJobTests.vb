@@ -182,6 +182,7 @@ Public Class PageJobTests
         Assert.Contains("<td>haemogram.txt</td><td>02/12/2026</td><td>Haemogram</td><td>Document</td>", list)
         Assert.DoesNotContain("ultrasound", list)
         Assert.Contains("No files in this folder.", page.Get("/EMR/PatientFileList.axd?PT_NO=" & ptNo & "&physlno=3&Type=&CallFrom="))
+        Assert.Contains("<h1>Sign in</h1>", New PageSession("").Get("/EMR/PatientFileList.axd?PT_NO=" & ptNo & "&physlno=1&Type=&CallFrom="))
     End Sub
 
     <Fact>
