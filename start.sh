@@ -16,13 +16,18 @@ dotnet build "$top/stubs/SignIn/SignIn.vbproj" -nologo -v q -clp:NoSummary
 
 if [ ! -d "$run/pgdata" ]; then
   mkdir -p "$run/pgdata"
-  [ ${#as_pg[@]} -eq 0 ] || chown postgres "$run/pgdata"
-  "${as_pg[@]}" "$pgbin/initdb" -D "$run/pgdata" -U postgres --auth=trust >"$run/initdb.log"
+  if [ ${#as_pg[@]} -gt 0 ]; then
+    # The postgres user must reach its data folder: where it can't reach the work tree (under /root, say),
+    # the folder is made in /tmp and linked from .run
+    runuser -u postgres -- test -x "$run" || { rmdir "$run/pgdata"; ln -s "$(mktemp -d /tmp/pgdata.XXXXXX)" "$run/pgdata"; }
+    chown postgres "$(readlink -f "$run/pgdata")"
+  fi
+  "${as_pg[@]}" "$pgbin/initdb" -D "$(readlink -f "$run/pgdata")" -U postgres --auth=trust >"$run/initdb.log"
   fresh=1
 fi
-chmod 0777 "$run"
-"${as_pg[@]}" "$pgbin/pg_ctl" -D "$run/pgdata" -l "$run/postgres.log" -w \
-  -o "-p $PG_PORT -k $run -c listen_addresses=localhost" start >/dev/null
+pgdata=$(readlink -f "$run/pgdata")
+"${as_pg[@]}" "$pgbin/pg_ctl" -D "$pgdata" -l "$pgdata/server.log" -w \
+  -o "-p $PG_PORT -k /tmp -c listen_addresses=localhost" start >/dev/null
 psql=(psql -q -v ON_ERROR_STOP=1 -h localhost -p "$PG_PORT")
 if [ -n "${fresh:-}" ]; then
   "${psql[@]}" -U postgres -c "CREATE ROLE cas LOGIN" -c "CREATE DATABASE cas OWNER cas"

@@ -10,6 +10,6 @@ done
 if [ -f "$run/pgdata/postmaster.pid" ]; then
   as_pg=()
   [ "$(id -u)" = 0 ] && as_pg=(runuser -u postgres --)
-  "${as_pg[@]}" "$(ls -d /usr/lib/postgresql/*/bin | tail -n 1)/pg_ctl" -D "$run/pgdata" -m fast -w stop >/dev/null
+  "${as_pg[@]}" "$(ls -d /usr/lib/postgresql/*/bin | tail -n 1)/pg_ctl" -D "$(readlink -f "$run/pgdata")" -m fast -w stop >/dev/null
 fi
 exit 0

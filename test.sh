@@ -3,7 +3,7 @@
 set -uo pipefail
 top=$(cd "$(dirname "$0")" && pwd)
 bash "$top/stop.sh"
-rm -rf "$top/.run"
+rm -rf "$(readlink -f "$top/.run/pgdata")" "$top/.run"
 bash "$top/start.sh" || { bash "$top/stop.sh"; exit 1; }
 dotnet test "$top/tests/PageTests.vbproj" 2>&1 | tee "$top/.run/test.log"
 rc=${PIPESTATUS[0]}
