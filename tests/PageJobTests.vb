@@ -62,6 +62,13 @@ Public Class PageJobTests
         Assert.Equal(3000, New FileInfo(stored).Length)
     End Sub
 
+    'Opens the page from the sample admission's discharge summary with a new transaction number, which it returns
+    Private Shared Function OpenForTheDischargeSummary(ByVal page As PageSession) As String
+        Dim trSlno = PageSession.NewPatientNo()
+        page.Open("PT_NO=PT0001&CallFrom=DS&IpNo=IP0001&DoCode=DOC01&TrSlno=" & trSlno & "&CVSLNO=CV0001")
+        Return trSlno
+    End Function
+
     <Fact>
     Public Sub TheOpeningModes()
         Dim ptNo = PageSession.NewPatientNo()
@@ -77,8 +84,7 @@ Public Class PageJobTests
         page.PostBack("btnRefresh")
         Assert.Equal({"Radiology", "ConsentForms"}, page.Folders())
 
-        Dim trSlno = PageSession.NewPatientNo()
-        page.Open("PT_NO=PT0001&CallFrom=DS&IpNo=IP0001&DoCode=DOC01&TrSlno=" & trSlno & "&CVSLNO=CV0001")
+        Dim trSlno = OpenForTheDischargeSummary(page)
         Dim dsSlno = PageSession.Query("SELECT DSN_SLNO FROM DISCHARGE_SUMMARY WHERE DSC_TRSLNO = @p0", trSlno).Rows(0)(0).ToString()
         Assert.Equal(dsSlno, page.Value("hidDsSlno"))
         Assert.Contains("SetAlignment();", page.Scripts())
@@ -99,9 +105,8 @@ Public Class PageJobTests
 
     <Fact>
     Public Sub SaveInDischargeSummaryMode()
-        Dim trSlno = PageSession.NewPatientNo()
         Dim page As New PageSession()
-        page.Open("PT_NO=PT0001&CallFrom=DS&IpNo=IP0001&DoCode=DOC01&TrSlno=" & trSlno & "&CVSLNO=CV0001")
+        Dim trSlno = OpenForTheDischargeSummary(page)
         SaveFile(page, 1, "summary.pdf", "discharge letter", "Discharge letter")
         Assert.Contains("ShowError('Info','Attachment added')", page.Html)
         Dim row = PageSession.Query("SELECT * FROM PATIENT_FILE WHERE PFC_TRSLNO = @p0", trSlno).Rows.Cast(Of DataRow).Single()
