@@ -30,7 +30,7 @@ Public Class PageJobTests
         page.Open("PT_NO=" & ptNo)
         Assert.Equal({"LabReports", "Radiology(1)", "ConsentForms"}, page.Folders())
         Assert.Equal("1", page.Value("hidphyslno"))
-        Assert.Contains("LoadPatFiles();", page.Html)
+        Assert.Contains("LoadPatFiles();", page.Scripts())
 
         Dim anonymous As New PageSession("")
         anonymous.Open("PT_NO=" & ptNo)
