@@ -350,6 +350,7 @@ Partial Class EMR_PatientFileAttachment
             Createress.Close()
             If Createress.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
                 If InStr(Createress.StatusDescription, "The system cannot find the path specified", CompareMethod.Binary) > 0 Then
+                    If folder_name = patientfolder Then Return False
                     If FolderCreate(patientfolder, userName, pass, ftpPath, patientfolder) = True Then
                         If FolderCreate(folder_name, userName, pass, ftpPath, patientfolder) = True Then
                             Return True

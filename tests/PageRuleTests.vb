@@ -34,16 +34,18 @@ Public Class PageRuleTests
     End Sub
 
     <Fact>
-    Public Sub AnFtpStoreThatRefusesFailsTheSaveAndIsLogged()
-        Dim ptNo = PageSession.NewPatientNo()
-        PageSession.Query("INSERT INTO SCANNED_FILEPATH SELECT (SELECT MAX(SFN_PATHID) + 1 FROM SCANNED_FILEPATH), SFC_FTPPATH, SFC_FTPPATHUSNAME, 'wrong' FROM SCANNED_FILEPATH WHERE SFN_PATHID = 1;" &
-                          "INSERT INTO PATIENT (PTC_PTNO, PTC_NAME, PTN_PATHID) SELECT @p0, 'Refused', MAX(SFN_PATHID) FROM SCANNED_FILEPATH", ptNo)
-        Dim page = OpenAttachForm(ptNo)
-        page.PostBack("btAdd", Nothing, ptNo & ".txt", Text.Encoding.UTF8.GetBytes("a"))
-        Assert.Contains("File cannot be uploaded.", page.Html)
-        Assert.Empty(Saved(ptNo))
-        Dim log = File.ReadAllText(Path.Combine(PageSession.Root, "src", "App_Data", "ErrorLog.txt"))
-        Assert.Matches("(?s)Method : UploadFile .*" & ptNo, log)
+    Public Sub AnFtpStoreThatRefusesOrLacksItsDocumentsFolderFailsTheSaveAndIsLogged()
+        For Each store In {"SFC_FTPPATH, SFC_FTPPATHUSNAME, 'wrong'", "SFC_FTPPATH || '/Missing', SFC_FTPPATHUSNAME, SFC_FTPPATHPWD"}
+            Dim ptNo = PageSession.NewPatientNo()
+            PageSession.Query("INSERT INTO SCANNED_FILEPATH SELECT (SELECT MAX(SFN_PATHID) + 1 FROM SCANNED_FILEPATH), " & store & " FROM SCANNED_FILEPATH WHERE SFN_PATHID = 1;" &
+                              "INSERT INTO PATIENT (PTC_PTNO, PTC_NAME, PTN_PATHID) SELECT @p0, 'Refused', MAX(SFN_PATHID) FROM SCANNED_FILEPATH", ptNo)
+            Dim page = OpenAttachForm(ptNo)
+            page.PostBack("btAdd", Nothing, ptNo & ".txt", Text.Encoding.UTF8.GetBytes("a"))
+            Assert.Contains("File cannot be uploaded.", page.Html)
+            Assert.Empty(Saved(ptNo))
+            Dim log = File.ReadAllText(Path.Combine(PageSession.Root, "src", "App_Data", "ErrorLog.txt"))
+            Assert.Matches("(?s)Method : UploadFile .*" & ptNo, log)
+        Next
     End Sub
 
     <Fact>
