@@ -190,11 +190,12 @@ Partial Class EMR_PatientFileAttachment
             End Using
 
             ftp.ContentLength = byt.Length
-            Dim rs As IO.Stream = ftp.GetRequestStream()
-            rs.Write(byt, 0, byt.Length)
-            rs.Close()
+            Using rs As IO.Stream = ftp.GetRequestStream()
+                rs.Write(byt, 0, byt.Length)
+            End Using
 
             Dim ftpresponse As FtpWebResponse = DirectCast(ftp.GetResponse(), FtpWebResponse)
+            ftpresponse.Close()
             Return True
         Catch ex As WebException
             Dim response As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
@@ -267,6 +268,7 @@ Partial Class EMR_PatientFileAttachment
                     FileUpload1.SaveAs(sFilePath + newfilename)
                 End If
                 UploadFile(sFilePath + newfilename, ftpImageBasePath & "/" & folderName & "/" & newfilename, ftpUserName, ftpPassword)
+                Dim fileLength As Long = New FileInfo(sFilePath + newfilename).Length
                 File.Delete(sFilePath + newfilename)
 
                 PtFiledto.IpNo = Request("IPNO")
@@ -284,7 +286,7 @@ Partial Class EMR_PatientFileAttachment
                 Else
                     PtFiledto.PatientFileType = "Image"
                 End If
-                PtFiledto.PatientFileSize = Math.Round((Val(FileUpload1.FileContent.Length) / 1024), 0).ToString
+                PtFiledto.PatientFileSize = Math.Round((Val(fileLength) / 1024), 0).ToString
                 PtFiledto.UserCode = Session("UserCode")
                 PtFiledto.VisitSlno = Request("VisitNo")
                 PtFiledto.physlno = hidphyslno.Value
@@ -293,8 +295,8 @@ Partial Class EMR_PatientFileAttachment
                     dttbl = DisDbddogno.GetIPadmissDischarge(Request("IPNo"))
                     If dttbl.Rows.Count > 0 Then
                         GenF.ConvertToDate(dttbl.Rows(0)("Admitdate"), ipadmitdate, "dd/MM/yyyy hh:mm:ss tt")
+                        GenF.ConvertToDate(dttbl.Rows(0)("Ipd_disc"), ipdischdate, "dd/MM/yyyy hh:mm:ss tt")
                     End If
-                    GenF.ConvertToDate(dttbl.Rows(0)("Ipd_disc"), ipdischdate, "dd/MM/yyyy hh:mm:ss tt")
                     PtFiledto.ipddate = ipadmitdate
                     PtFiledto.IPD_disc = ipdischdate
                     dtPatAge = DisDbddogno.GetPatAge(Request("pt_no"))
