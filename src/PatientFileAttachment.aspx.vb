@@ -209,9 +209,9 @@ Partial Class EMR_PatientFileAttachment
         Dim PtFiledto As New PatientFileDto()
         Dim DBFunctions As New ClassDbFunctions
         Dim DBload As New DataTable()
-        Dim DisDbddogno As New DischargeDiagnosisBLL()
+        Dim DisDiagnosisBll As New DischargeDiagnosisBLL()
         Dim dtPatAge As New DataTable()
-        Dim DStbl As New DischargeSummaryBLL()
+        Dim DS_BLL As New DischargeSummaryBLL()
         Dim dttbl As New DataTable()
         Dim GenF As New GenFunction
         Dim ipadmitdate As DateTime
@@ -223,8 +223,8 @@ Partial Class EMR_PatientFileAttachment
 
         Try
             Dim objBLLSettings As New SettingsBLL()
-            Dim objobjBLLSettingsDto As New HospitalSettingsDto()
-            objobjBLLSettingsDto = objBLLSettings.GetHospitalSettings()
+            Dim objSettingsDto As New HospitalSettingsDto()
+            objSettingsDto = objBLLSettings.GetHospitalSettings()
             Dim objNewfilename(2) As String   '2 Substring
             Dim dt As New DataTable
             ftpImageBasePath = ""
@@ -237,15 +237,15 @@ Partial Class EMR_PatientFileAttachment
                 ftpPassword = IIf(IsDBNull(dt.Rows(0)("SFC_FTPPATHPWD")), "", dt.Rows(0)("SFC_FTPPATHPWD"))
                 PtFiledto.ftpFilePathID = CInt(IIf(IsDBNull(dt.Rows(0)("SFN_PATHID")), 0, dt.Rows(0)("SFN_PATHID")))
             Else
-                ftpImageBasePath = objobjBLLSettingsDto.FtpImagePath
-                ftpUserName = objobjBLLSettingsDto.FtpUserName
-                ftpPassword = objobjBLLSettingsDto.FtpPassword
+                ftpImageBasePath = objSettingsDto.FtpImagePath
+                ftpUserName = objSettingsDto.FtpUserName
+                ftpPassword = objSettingsDto.FtpPassword
             End If
             If ftpImageBasePath = "" Then
                 'From hospitalsetting global admin
-                ftpImageBasePath = objobjBLLSettingsDto.FtpImagePath
-                ftpUserName = objobjBLLSettingsDto.FtpUserName
-                ftpPassword = objobjBLLSettingsDto.FtpPassword
+                ftpImageBasePath = objSettingsDto.FtpImagePath
+                ftpUserName = objSettingsDto.FtpUserName
+                ftpPassword = objSettingsDto.FtpPassword
             End If
             'Folder Create
             If FolderCreate(folderName, ftpUserName, ftpPassword, ftpImageBasePath, patientfolder) = True Then
@@ -292,14 +292,14 @@ Partial Class EMR_PatientFileAttachment
                 PtFiledto.physlno = hidphyslno.Value
                 PtFiledto.ftpFileName = newfilename
                 If Request("CallFrom") = "DS" Then
-                    dttbl = DisDbddogno.GetIPadmissDischarge(Request("IPNo"))
+                    dttbl = DisDiagnosisBll.GetIPadmissDischarge(Request("IPNo"))
                     If dttbl.Rows.Count > 0 Then
                         GenF.ConvertToDate(dttbl.Rows(0)("Admitdate"), ipadmitdate, "dd/MM/yyyy hh:mm:ss tt")
                         GenF.ConvertToDate(dttbl.Rows(0)("Ipd_disc"), ipdischdate, "dd/MM/yyyy hh:mm:ss tt")
                     End If
                     PtFiledto.ipddate = ipadmitdate
                     PtFiledto.IPD_disc = ipdischdate
-                    dtPatAge = DisDbddogno.GetPatAge(Request("pt_no"))
+                    dtPatAge = DisDiagnosisBll.GetPatAge(Request("pt_no"))
                     If dtPatAge.Rows.Count > 0 Then
                         PtFiledto.DayAge = CInt(dtPatAge.Rows(0)("PTN_DAYAGE"))
                         PtFiledto.MonthAge = CInt(dtPatAge.Rows(0)("PTN_MONTHAGE"))
@@ -307,7 +307,7 @@ Partial Class EMR_PatientFileAttachment
                     End If
                     PtFiledto.CvSlno = Request("CVSLNO")
                     PtFiledto.TrSlno = Request("TRSLNo")
-                    DStbl.SaveDSPatientDetails(PtFiledto, Request("IPNO"), Request("CVSLNO"), Request("TRSLNo"))
+                    DS_BLL.SaveDSPatientDetails(PtFiledto, Request("IPNO"), Request("CVSLNO"), Request("TRSLNo"))
                 Else
                     PtFileBll.Save(PtFiledto)
                 End If
@@ -345,13 +345,13 @@ Partial Class EMR_PatientFileAttachment
             ftp.Credentials = New NetworkCredential(userName, pass)
             ftp.Method = "MKD"
             ftp.KeepAlive = False
-            Dim Createress As FtpWebResponse = DirectCast(ftp.GetResponse(), FtpWebResponse)
-            Createress.Close()
+            Dim CreateResponse As FtpWebResponse = DirectCast(ftp.GetResponse(), FtpWebResponse)
+            CreateResponse.Close()
         Catch ex As WebException
-            Dim Createress As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
-            Createress.Close()
-            If Createress.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
-                If InStr(Createress.StatusDescription, "The system cannot find the path specified", CompareMethod.Binary) > 0 Then
+            Dim CreateResponse As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
+            CreateResponse.Close()
+            If CreateResponse.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
+                If InStr(CreateResponse.StatusDescription, "The system cannot find the path specified", CompareMethod.Binary) > 0 Then
                     If folder_name = patientfolder Then Return False
                     If FolderCreate(patientfolder, userName, pass, ftpPath, patientfolder) = True Then
                         If FolderCreate(folder_name, userName, pass, ftpPath, patientfolder) = True Then
@@ -365,7 +365,7 @@ Partial Class EMR_PatientFileAttachment
                 End If
 
             End If
-            Createress.Close()
+            CreateResponse.Close()
             Dim FunObj As New GenFunction
             FunObj.AddToLogFile("Method : " & MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
 
