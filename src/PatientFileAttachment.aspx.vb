@@ -30,7 +30,6 @@ Partial Class EMR_PatientFileAttachment
                 Dim DS_BLL As DischargeSummaryBLL = New DischargeSummaryBLL
                 Dim PhyFileBLL As PhyFileBLL = New PhyFileBLL()
                 Dim DTphyLoad As New DataTable
-                Dim sbWFilename As StringBuilder = New StringBuilder()
                 Dim SlnoNew As String
                 'For Patient File selection from Emr
                 Dim dtuserFloderNames As Data.DataTable
@@ -198,7 +197,6 @@ Partial Class EMR_PatientFileAttachment
             ftpresponse.Close()
             Return True
         Catch ex As WebException
-            Dim response As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
             Dim FunObj As New GenFunction
             FunObj.AddToLogFile("Method : " & MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             Throw
@@ -208,7 +206,6 @@ Partial Class EMR_PatientFileAttachment
         Dim PtFileBll As New PatientFileBLL()
         Dim PtFiledto As New PatientFileDto()
         Dim DBFunctions As New ClassDbFunctions
-        Dim DBload As New DataTable()
         Dim DisDiagnosisBll As New DischargeDiagnosisBLL()
         Dim dtPatAge As New DataTable()
         Dim DS_BLL As New DischargeSummaryBLL()
@@ -223,8 +220,7 @@ Partial Class EMR_PatientFileAttachment
 
         Try
             Dim objBLLSettings As New SettingsBLL()
-            Dim objSettingsDto As New HospitalSettingsDto()
-            objSettingsDto = objBLLSettings.GetHospitalSettings()
+            Dim objSettingsDto As HospitalSettingsDto = objBLLSettings.GetHospitalSettings()
             Dim objNewfilename(2) As String   '2 Substring
             Dim dt As New DataTable
             ftpImageBasePath = ""
@@ -385,7 +381,6 @@ Partial Class EMR_PatientFileAttachment
 
             End Using
         Catch ex As WebException
-            Dim res As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
             Return False
         End Try
         Return True
@@ -394,7 +389,6 @@ Partial Class EMR_PatientFileAttachment
         Try
 
         Catch ex As WebException
-            Dim res As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
             Return False
         End Try
         Return True
@@ -417,7 +411,6 @@ Partial Class EMR_PatientFileAttachment
     End Sub
 
     Protected Sub btFolderload_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btFolderload.ServerClick
-        Dim PhyFileBLL As New PhyFileBLL()
         divAttach.Visible = False
         RunScript("$('#tblFileList input[type=text]').hide();", False)
         DivContent1.Visible = True
@@ -431,7 +424,7 @@ Partial Class EMR_PatientFileAttachment
         Dim DBFunctions As ClassDbFunctions
         Dim SelectedDate As DateTime
         Dim dtcat As New DataTable
-        Dim sFileTypes, folderUrl, gvhidphyslno As String, aryPatFolder() As String
+        Dim folderUrl As String
         Dim sourceFolder As String = Server.MapPath(".") & "\..\Documents\Temp\"
         hidFolderName.Value = PhyFileBLL.GetPhyFolderName(CInt(hidphyslno.Value), "Y")
         Dim PatientFolder As String = ConfigurationManager.AppSettings("PatientFileFolder")
@@ -563,10 +556,6 @@ Partial Class EMR_PatientFileAttachment
     'Procedure Here
     Private Sub LoadPatFiles()
         Dim DTphyLoad As New DataTable
-        Dim sbWFilename As StringBuilder = New StringBuilder()
-        Dim DisDboloadBally As DataTable
-        Dim ArDisWFilename() As DataRow
-        Dim resultDisDbslno As String
         Dim PhyFileBLL As New PhyFileBLL()
         'get cat
         DTphyLoad = PhyFileBLL.GetPhyFileCategory("Y", Request("PT_NO"), 0, True, False, "")
